@@ -65,7 +65,7 @@ Public Class Abfrage_Fenster
         Try
 
 
-            Dim searchUrl As String = "https://api.melrizo.net/add-in/search/" & "?token=" & My.Settings.Token & "&search_term=" & HttpUtility.UrlEncode(My.Settings.searchTerm) & "&search_long_results=" & HttpUtility.UrlEncode(My.Settings.sucheExtended)
+            Dim searchUrl As String = My.Settings.ApiUrl & "add-in/search/" & "?token=" & My.Settings.Token & "&search_term=" & HttpUtility.UrlEncode(My.Settings.searchTerm) & "&search_long_results=" & HttpUtility.UrlEncode(My.Settings.sucheExtended)
 
             ' add optional parameters
             ' jahr
@@ -220,7 +220,7 @@ Public Class Abfrage_Fenster
 
             For Each resultLine In resultBox.Items
                 ' define URL String for current company
-                Dim url As String = "URL;https://api.melrizo.net/add-in/report/" & "?token=" & My.Settings.Token & "&search_term=" & HttpUtility.UrlEncode(My.Settings.searchTerm) & "&search_long_results=" & HttpUtility.UrlEncode(My.Settings.sucheExtended) & "&report_string=" & HttpUtility.UrlEncode(resultLine.ToString)
+                Dim url As String = "URL;" & My.Settings.ApiUrl & "add-in/report/" & "?token=" & My.Settings.Token & "&search_term=" & HttpUtility.UrlEncode(My.Settings.searchTerm) & "&search_long_results=" & HttpUtility.UrlEncode(My.Settings.sucheExtended) & "&report_string=" & HttpUtility.UrlEncode(resultLine.ToString)
 
                 ' add optional paramters
                 ' Jahr
@@ -325,7 +325,7 @@ Public Class Abfrage_Fenster
 
                 'define URL String for query
 
-                Dim searchUrl As String = "URL;https://api.melrizo.net/add-in/report/" & "?token=" & My.Settings.Token & "&search_term=" & HttpUtility.UrlEncode(My.Settings.searchTerm) & "&search_long_results=" & HttpUtility.UrlEncode(My.Settings.sucheExtended) & "&report_string=" & HttpUtility.UrlEncode(resultBox.SelectedItem.ToString)
+                Dim searchUrl As String = "URL;" & My.Settings.ApiUrl & "add-in/report/" & "?token=" & My.Settings.Token & "&search_term=" & HttpUtility.UrlEncode(My.Settings.searchTerm) & "&search_long_results=" & HttpUtility.UrlEncode(My.Settings.sucheExtended) & "&report_string=" & HttpUtility.UrlEncode(resultBox.SelectedItem.ToString)
 
                 ' add optional parameters
                 ' jahr

@@ -65,7 +65,7 @@ Public Class bulkForm
             ' value or a non-string element, ends in the Catch.
             Try
                 ' Token an Server senden
-                tokenSend = "https://api.reportservice.example/add-in/search/?token=" & My.MySettings.Default.Token _
+                tokenSend = My.MySettings.Default.ApiUrl & "add-in/search/?token=" & My.MySettings.Default.Token _
                              & "&search_term=" & HttpUtility.UrlEncode(searchTerm) _
                              & "&search_long_results=true"
 
@@ -282,7 +282,7 @@ Public Class bulkForm
                 Try
                     ' Token an Server senden hier immer Kurzsuche.
                     Dim tokenSend As String
-                    tokenSend = "https://api.reportservice.example/add-in/search/?token=" & My.MySettings.Default.Token _
+                    tokenSend = My.MySettings.Default.ApiUrl & "add-in/search/?token=" & My.MySettings.Default.Token _
                                     & "&search_term=" & HttpUtility.UrlEncode(searchTerm)
                     ' Defining what was searched.
                     row.Cells("searchLongLocked").Value = "0"
@@ -455,7 +455,7 @@ Public Class bulkForm
                     End If
                     Dim tokenSend As String
                     ' The "URL;" prefix marks the connection string as an Excel web query.
-                    tokenSend = "URL;https://api.reportservice.example/add-in/report/?token=" & My.MySettings.Default.Token _
+                    tokenSend = "URL;" & My.MySettings.Default.ApiUrl & "add-in/report/?token=" & My.MySettings.Default.Token _
                                  & "&search_term=" & HttpUtility.UrlEncode(searchTerm) _
                                  & "&report_string=" & HttpUtility.UrlEncode(searchResults) _
                                  & "&search_long_results=" & HttpUtility.UrlEncode(searchLong)

@@ -1,0 +1,3 @@
+Public Class ProgressForm
+
+End Class
