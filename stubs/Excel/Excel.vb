@@ -177,9 +177,11 @@ Public Class Worksheet
     End Sub
 
     Private Shared Function ColumnNumber(letters As String) As Integer
+        Dim number As Integer = 0
         For Each letter As Char In letters.ToUpperInvariant()
-            ColumnNumber = ColumnNumber * 26 + AscW(letter) - AscW("A"c) + 1
+            number = number * 26 + AscW(letter) - AscW("A"c) + 1
         Next
+        Return number
     End Function
 End Class
 
