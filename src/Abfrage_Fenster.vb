@@ -92,9 +92,10 @@ Public Class Abfrage_Fenster
             Dim searchWebRequest As HttpWebRequest = HttpWebRequest.Create(searchUrl)
             searchWebRequest.UserAgent = "Test"
             Dim searchresponseStream As Stream = CType(searchWebRequest.GetResponse(), HttpWebResponse).GetResponseStream()
-            Dim searchStreamReader As New StreamReader(searchresponseStream)
-            Dim searchhtml As String = searchStreamReader.ReadToEnd()
-            searchStreamReader.Close()
+            Dim searchhtml As String
+            Using searchStreamReader As New StreamReader(searchresponseStream)
+                searchhtml = searchStreamReader.ReadToEnd()
+            End Using
 
             ' put report response into results box
 
@@ -171,20 +172,27 @@ Public Class Abfrage_Fenster
             searchCount = resultBox.Items.Count
             newbackform.ProgressBar1.Maximum = searchCount
 
+            If wb Is Nothing Then
+                MsgBox("Bitte öffne zuerst ein Excel Workbook!")
+                Exit Sub
+            End If
+
             openSheets = wb.Sheets.Count
-            ' Worked example: with 200 sheets open and 60 results, availableSheets is 50 and
-            ' tooMuch is 10.
-            availableSheets = maxworksheetcount - openSheets
+            ' The overview sheet counts as well. Worked example: with 200 sheets open and 60
+            ' results, availableSheets is 49 and tooMuch is 11.
+            availableSheets = maxworksheetcount - openSheets - 1
 
             If (searchCount > availableSheets) Then
 
                 tooMuch = searchCount - availableSheets
 
                 System.Windows.Forms.MessageBox.Show(tooMuch.ToString & " ausgewählte Firmen sind mit dieser Excel Version zu viel. Excel erlaubt nur " & maxworksheetcount.ToString & " Blätter in einem Arbeitsbuch.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                GoTo ExitDownload
 
             Else
-                ' A confirmation appears only above 50 sheets. Answering No jumps past Close,
-                ' which is fine because the progress form has not been shown yet.
+                ' A confirmation appears only above 50 sheets. Answering No, like too many sheets
+                ' above, jumps past Close, which is fine because the progress form has not been
+                ' shown yet.
                 If searchCount > 50 Then
                     Dim result = MessageBox.Show("Diese Operation benötigt viel Arbeitsspeicher. " & searchCount.ToString & " Blätter werden hinzugefügt. " & "Falls" & "du viele andere Programme offen hast, solltest du diese besser erst schließen, sonst könnte dein PC abstürzen. Möchtest du fortfahren?", "Arbeitsspeicher Warnung", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
 
@@ -219,6 +227,10 @@ Public Class Abfrage_Fenster
             Dim actRow As Integer = 3
 
             For Each resultLine In resultBox.Items
+                ' Error lines are no reports, as in the single download below.
+                If resultLine = "No search results." OrElse resultLine = "Error: Token invalid." OrElse resultLine = "Error: Search Term empty." OrElse resultLine = "Error: Token request limit reached." Then
+                    Continue For
+                End If
                 ' define URL String for current company
                 Dim url As String = "URL;" & My.Settings.ApiUrl & "add-in/report/" & "?token=" & My.Settings.Token & "&search_term=" & HttpUtility.UrlEncode(My.Settings.searchTerm) & "&search_long_results=" & HttpUtility.UrlEncode(My.Settings.sucheExtended) & "&report_string=" & HttpUtility.UrlEncode(resultLine.ToString)
 
@@ -290,7 +302,8 @@ Public Class Abfrage_Fenster
 
 
                 Catch ex As Exception
-                    MsgBox("Bitte öffne zuerst ein Excel Workbook!")
+                    Globals.ThisAddIn.Application.DisplayAlerts = True
+                    MsgBox(ex.ToString)
                     newbackform.Close()
                     Exit Sub
                 End Try
@@ -369,7 +382,8 @@ Public Class Abfrage_Fenster
                     End Try
 
                 Catch ex As Exception
-                    MsgBox("Bitte öffne zuerst ein Excel Workbook!")
+                    Globals.ThisAddIn.Application.DisplayAlerts = True
+                    MsgBox(If(wb Is Nothing, "Bitte öffne zuerst ein Excel Workbook!", ex.ToString))
                     newbackform.Close()
                     Exit Sub
                 End Try

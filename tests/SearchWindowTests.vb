@@ -137,7 +137,30 @@ Public Class SearchWindowTests
             Host.Worksheets.Add()
         Loop
         window.buttonReport.PerformClick()
-        Assert.StartsWith("1 ausgewählte Firmen sind mit dieser Excel Version zu viel.", Messages.Last())
+        Assert.StartsWith("2 ausgewählte Firmen sind mit dieser Excel Version zu viel.", Messages.Last())
+        Assert.Equal(248, Host.ActiveWorkbook.Sheets.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Downloads_ShowAFailedQueryAndAMissingWorkbook()
+        Dim window As Abfrage_Fenster = Search("Testwerk")
+        ' a line the service no longer has
+        window.resultBox.Items.Add("Testwerk Software GmbH, Dresden, 1999")
+        window.resultBox.SelectedIndex = 1
+        window.buttonReport.PerformClick()
+        Assert.StartsWith("System.Net.WebException", Messages.Last())
+        Assert.True(Host.DisplayAlerts)
+
+        window.alleDownload.Checked = True
+        window.buttonReport.PerformClick()
+        Assert.StartsWith("System.Net.WebException", Messages.Last())
+        Assert.True(Host.DisplayAlerts)
+
+        Host.ActiveWorkbook = Nothing
+        window.buttonReport.PerformClick()
+        window.alleDownload.Checked = False
+        window.buttonReport.PerformClick()
+        Assert.Equal({"Bitte öffne zuerst ein Excel Workbook!", "Bitte öffne zuerst ein Excel Workbook!"}, Messages.Skip(2))
     End Sub
 
     <Fact>

@@ -18,7 +18,8 @@ End Enum
 Public Class Application
     Public Property DisplayAlerts As Boolean = True
     Public ReadOnly Property Version As String = "16.0"
-    Public ReadOnly Property ActiveWorkbook As New Workbook()
+    ''' <summary>Nothing while no workbook is open.</summary>
+    Public Property ActiveWorkbook As New Workbook()
 
     Public ReadOnly Property Worksheets As Sheets
         Get
