@@ -60,6 +60,7 @@ Public Class bulkForm
 
             ' ComboBox initialisieren
             searchResultsCell.Items.Clear()
+            searchResultsCell.Value = Nothing
 
             ' Any failure below, including a network error, a missing "data" property, a non-array
             ' value or a non-string element, ends in the Catch.
@@ -72,19 +73,20 @@ Public Class bulkForm
                 ' Define what string gets returned.
                 SearchGridView.Rows(e.RowIndex).Cells("searchLongLocked").Value = "true"
 
+                ' The Locked columns record the parameters that produced the current result
+                ' list. The download reads them instead of the editable cells, so later edits
+                ' do not mismatch the chosen result.
+                SearchGridView.Rows(e.RowIndex).Cells("jahrColumnLocked").Value = jahrColumn
+                SearchGridView.Rows(e.RowIndex).Cells("firmenSitzLocked").Value = firmenSitz
+
                 ' Jahr Suche ändert das Verhalten der Suche auf dem Server:
                 If Trim(jahrColumn) <> "" Then
                     tokenSend = tokenSend & "&search_start_year=" & HttpUtility.UrlEncode(jahrColumn)
-                    ' The Locked columns record the parameters that produced the current result
-                    ' list. The download reads them instead of the editable cells, so later edits
-                    ' do not mismatch the chosen result.
-                    SearchGridView.Rows(e.RowIndex).Cells("jahrColumnLocked").Value = jahrColumn
                 End If
 
                 ' Firmensitz  Suche ändert das Verhalten der Suche auf dem Server:
                 If Trim(firmenSitz) <> "" Then
                     tokenSend = tokenSend & "&search_location=" & HttpUtility.UrlEncode(firmenSitz)
-                    SearchGridView.Rows(e.RowIndex).Cells("firmenSitzLocked").Value = firmenSitz
 
                 End If
 
@@ -97,10 +99,11 @@ Public Class bulkForm
                 ' Die Response kommt via JSON im Body an. Parse es in ein Stream.
                 Dim dataStream As Stream = response.GetResponseStream()
 
-                Dim reader As New StreamReader(dataStream)
-                Dim responseString As String = reader.ReadToEnd()
+                Dim responseString As String
+                Using reader As New StreamReader(dataStream)
+                    responseString = reader.ReadToEnd()
+                End Using
                 ' Deserialize the JSON response into a our object.
-                reader.Close()
 
                 ' The body is expected as {"data": [string, ...]}. Each string becomes one
                 ' selectable result.
@@ -269,7 +272,7 @@ Public Class bulkForm
             ' Handle desired token request
             firmenSitz = row.Cells("firmenSitz").Value
             ' Year and seat are read from the editable cells here and copied into the Locked
-            ' columns only when non-blank.
+            ' columns, blank or not.
             jahrColumn = row.Cells("jahrColumn").Value
             searchTerm = Convert.ToString(row.Cells("Company_Search").Value)
             searchResultsCell = CType(row.Cells("Search_Results"), DataGridViewComboBoxCell)
@@ -279,6 +282,7 @@ Public Class bulkForm
 
             ' Token Request is only allowed if search_button is ticked and search term is not null
             If checkboxChecked AndAlso Not String.IsNullOrWhiteSpace(searchTerm) Then
+                searchResultsCell.Value = Nothing
                 Try
                     ' Token an Server senden hier immer Kurzsuche.
                     Dim tokenSend As String
@@ -286,17 +290,17 @@ Public Class bulkForm
                                     & "&search_term=" & HttpUtility.UrlEncode(searchTerm)
                     ' Defining what was searched.
                     row.Cells("searchLongLocked").Value = "0"
+                    row.Cells("jahrColumnLocked").Value = jahrColumn
+                    row.Cells("firmenSitzLocked").Value = firmenSitz
 
                     ' Jahr Suche ändert das Verhalten der Suche auf dem Server:
                     If Trim(jahrColumn) <> "" Then
                         tokenSend = tokenSend & "&search_start_year=" & HttpUtility.UrlEncode(jahrColumn)
-                        row.Cells("jahrColumnLocked").Value = jahrColumn
                     End If
 
                     ' Firmensitz  Suche ändert das Verhalten der Suche auf dem Server:
                     If Trim(firmenSitz) <> "" Then
                         tokenSend = tokenSend & "&search_location=" & HttpUtility.UrlEncode(firmenSitz)
-                        row.Cells("firmenSitzLocked").Value = firmenSitz
                     End If
 
                     ' Define what string gets returned.
@@ -310,10 +314,11 @@ Public Class bulkForm
                     ' Die Response kommt via JSON im Body an. Parse es in ein Stream.
                     Dim dataStream As Stream = response.GetResponseStream()
 
-                    Dim reader As New StreamReader(dataStream)
-                    Dim responseString As String = reader.ReadToEnd()
+                    Dim responseString As String
+                    Using reader As New StreamReader(dataStream)
+                        responseString = reader.ReadToEnd()
+                    End Using
                     ' Deserialize the JSON response into our object.
-                    reader.Close()
 
                     Using doc As JsonDocument = JsonDocument.Parse(responseString)
                         Dim root = doc.RootElement
@@ -332,7 +337,7 @@ Public Class bulkForm
 
                 Catch ex As Exception
                     ' Failures are not reported here. The row keeps the empty list it got at the
-                    ' start of this pass.
+                    ' start of this pass, and no chosen result.
                     Continue For
                 End Try
             End If
@@ -379,8 +384,8 @@ Public Class bulkForm
         ' Anzahl der vorhandenen Blätter
         Dim existingSheets As Integer = xlWorkbook.Sheets.Count
 
-        ' Berechne die Anzahl der verbleibenden Blätter
-        Dim remainingSheets As Integer = maxSheets - existingSheets
+        ' Berechne die Anzahl der verbleibenden Blätter, ohne das Übersichtsblatt
+        Dim remainingSheets As Integer = maxSheets - existingSheets - 1
 
         ' Zählvariable für die Anzahl der geplanten neuen Blätter
         Dim newSheetsCount As Integer = 0
@@ -392,11 +397,12 @@ Public Class bulkForm
             End If
         Next
 
-        ' Example: with a limit of 1000, 990 existing sheets and 15 checked rows, 10 sheets remain
-        ' and 5 are reported as too many.
+        ' Example: with a limit of 1000, 990 existing sheets and 15 checked rows, 9 sheets remain
+        ' beside the index sheet and 6 are reported as too many. Nothing is downloaded then.
         If newSheetsCount > remainingSheets Then
             Dim excessSheets As Integer = newSheetsCount - remainingSheets
             MessageBox.Show(excessSheets.ToString() + " ausgewählte Firmen sind mit dieser Excel Version zu viel. Excel erlaubt nur " + maxSheets.ToString() + " Blätter in einem Arbeitsbuch.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
         ElseIf newSheetsCount > 50 Then
             ' Warning Message
             Dim WarningResult As DialogResult = MessageBox.Show("Diese Operation benötigt viel Arbeitsspeicher. " + newSheetsCount.ToString() + " Blätter werden hinzugefügt. Falls du viele andere Programme offen hast, solltest du diese besser erst schließen, sonst könnte dein PC abstürzen. Möchtest du fortfahren?", "Arbeitsspeicher Warnung", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
@@ -518,6 +524,7 @@ Public Class bulkForm
                         row.Cells("Selected_Company").Value = False
                     Catch ex As Exception
                         ' skip missing files, only log missing files
+                        Globals.ThisAddIn.Application.DisplayAlerts = True
                         errorresults.Add(searchTerm)
                     End Try
                 End If

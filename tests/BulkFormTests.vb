@@ -45,6 +45,14 @@ Public Class BulkFormTests
         Assert.Equal("Nordlicht Bäckerei KG, Kiel, 2021", Results(bulk, 1).Value)
         Assert.Empty(Results(bulk, 2).Items)
         Assert.True(bulk.buttonDownload.Enabled)
+
+        ' searched again without the year, and with a year that finds nothing
+        bulk.SearchGridView.Rows(0).Cells("jahrColumn").Value = Nothing
+        bulk.SearchGridView.Rows(1).Cells("jahrColumn").Value = "2030"
+        bulk.buttonSuche.PerformClick()
+        Assert.Null(Results(bulk, 1).Value)
+        bulk.buttonDownload.PerformClick()
+        Assert.Equal("Alle Berichte wurden erfolgreich heruntergeladen.", Messages.Last())
     End Sub
 
     <Fact>
@@ -58,6 +66,13 @@ Public Class BulkFormTests
         Assert.Equal({"true", "0"}, Column(bulk, "searchLongLocked"))
         Assert.Empty(Results(bulk, 1).Items)
         Assert.True(bulk.buttonDownload.Enabled)
+
+        ' searched again without the seat, then a report of another seat chosen
+        bulk.SearchGridView.Rows(0).Cells("firmenSitz").Value = Nothing
+        click.Invoke(bulk.SearchGridView, {New DataGridViewCellEventArgs(bulk.Search_Button.Index, 0)})
+        Results(bulk, 0).Value = Results(bulk, 0).Items(2)
+        bulk.buttonDownload.PerformClick()
+        Assert.Equal("Alle Berichte wurden erfolgreich heruntergeladen.", Messages.Last())
     End Sub
 
     <Fact>
@@ -90,6 +105,7 @@ Public Class BulkFormTests
         bulk.buttonDownload.PerformClick()
 
         Assert.Equal("2 Berichte konnten nicht heruntergeladen werden und bleiben mit einem Häkchen markiert.", Messages.Last())
+        Assert.True(Host.DisplayAlerts)
         Assert.Equal({False, True, True}, Column(bulk, "Selected_Company"))
         Assert.Equal(2, Sheet("GReports").Hyperlinks.Count)
     End Sub
