@@ -450,8 +450,8 @@ ExitDownload:
             End If
 
 
-            Dim excelCounter As Integer = -1
-            Dim excelRowCounter As Integer = -1
+            Dim gridRowIndex As Integer = -1
+            Dim previousRow As Integer = -1
             ' Column positions are taken relative to the first selected cell, so the selection can
             ' start in any column. For C5:E9, minColumn is 3 and column E maps to 3, the year.
             Dim minColumn As Integer = myRange.Cells(1).Column
@@ -459,45 +459,45 @@ ExitDownload:
 
             For Each cell In myRange.Cells
 
-                Dim startRow As Integer = cell.Row
-                Dim startColumn As Integer = cell.Column - minColumn + 1
+                Dim currentRow As Integer = cell.Row
+                Dim relativeColumn As Integer = cell.Column - minColumn + 1
 
 
                 ' A new grid row starts whenever the Excel row changes, which relies on Cells
                 ' being enumerated row by row.
-                If (startRow <> excelRowCounter) Then
+                If (currentRow <> previousRow) Then
                     ' add a new Row
-                    excelCounter = bulkForm.SearchGridView.Rows.Add()
-                    excelRowCounter = startRow
+                    gridRowIndex = bulkForm.SearchGridView.Rows.Add()
+                    previousRow = currentRow
 
 
                 End If
 
-                If startColumn = 1 Then
+                If relativeColumn = 1 Then
                     ' A row with a blank name cell is added unchecked, so it stays visible but is
                     ' not selected.
                     If Not IsNothing(cell.Value) Then
-                        bulkForm.SearchGridView.Rows(excelCounter).Cells(bulkForm.SearchGridView.Columns.Item("Selected_Company").Index).Value = True
-                        bulkForm.SearchGridView.Rows(excelCounter).Cells(bulkForm.SearchGridView.Columns.Item("Company_Search").Index).Value = cell.Value
+                        bulkForm.SearchGridView.Rows(gridRowIndex).Cells(bulkForm.SearchGridView.Columns.Item("Selected_Company").Index).Value = True
+                        bulkForm.SearchGridView.Rows(gridRowIndex).Cells(bulkForm.SearchGridView.Columns.Item("Company_Search").Index).Value = cell.Value
                     Else
-                        bulkForm.SearchGridView.Rows(excelCounter).Cells(bulkForm.SearchGridView.Columns.Item("Selected_Company").Index).Value = False
+                        bulkForm.SearchGridView.Rows(gridRowIndex).Cells(bulkForm.SearchGridView.Columns.Item("Selected_Company").Index).Value = False
 
                     End If
 
-                ElseIf startColumn = 2 Then
+                ElseIf relativeColumn = 2 Then
                     If Not IsNothing(cell.Value) Then
-                        bulkForm.SearchGridView.Rows(excelCounter).Cells(bulkForm.SearchGridView.Columns.Item("firmenSitz").Index).Value = cell.Value
+                        bulkForm.SearchGridView.Rows(gridRowIndex).Cells(bulkForm.SearchGridView.Columns.Item("firmenSitz").Index).Value = cell.Value
                     End If
 
-                ElseIf startColumn = 3 Then
+                ElseIf relativeColumn = 3 Then
                     If Not IsNothing(cell.Value) Then
-                        bulkForm.SearchGridView.Rows(excelCounter).Cells(bulkForm.SearchGridView.Columns.Item("jahrColumn").Index).Value = cell.Value
+                        bulkForm.SearchGridView.Rows(gridRowIndex).Cells(bulkForm.SearchGridView.Columns.Item("jahrColumn").Index).Value = cell.Value
                     End If
 
                 End If
 
-                bulkForm.SearchGridView.Rows(excelCounter).Cells(bulkForm.SearchGridView.Columns.Item("Search_Button").Index).Value = "Suche"
-                bulkForm.SearchGridView.Rows(excelCounter).Cells(bulkForm.SearchGridView.Columns.Item("searchLongLocked").Index).Value = "0"
+                bulkForm.SearchGridView.Rows(gridRowIndex).Cells(bulkForm.SearchGridView.Columns.Item("Search_Button").Index).Value = "Suche"
+                bulkForm.SearchGridView.Rows(gridRowIndex).Cells(bulkForm.SearchGridView.Columns.Item("searchLongLocked").Index).Value = "0"
 
             Next
 
