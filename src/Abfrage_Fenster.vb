@@ -29,11 +29,11 @@ Public Class Abfrage_Fenster
             Exit Sub
         End If
 
-        Dim newform As ProgressForm = New ProgressForm()
-        newform.ProgressBar1.Minimum = 0
-        newform.ProgressBar1.Maximum = 1
-        newform.ProgressBar1.Value = 0
-        newform.Show()
+        Dim progressForm As ProgressForm = New ProgressForm()
+        progressForm.ProgressBar1.Minimum = 0
+        progressForm.ProgressBar1.Maximum = 1
+        progressForm.ProgressBar1.Value = 0
+        progressForm.Show()
         ' DoEvents lets the progress form paint before the request blocks the UI thread.
         Application.DoEvents()
 
@@ -132,12 +132,12 @@ Public Class Abfrage_Fenster
 
         Catch ex As Exception
             MsgBox(ex.ToString)
-            newform.Close()
+            progressForm.Close()
         End Try
 
-        newform.ProgressBar1.Value += 1
+        progressForm.ProgressBar1.Value += 1
         Application.DoEvents()
-        newform.Close()
+        progressForm.Close()
 
 
     End Sub
@@ -156,9 +156,9 @@ Public Class Abfrage_Fenster
         Dim maxworksheetcount = 250
 
         ' create form for progress bar
-        Dim newbackform As ProgressForm = New ProgressForm()
-        newbackform.ProgressBar1.Minimum = 0
-        newbackform.ProgressBar1.Value = 0
+        Dim progressForm As ProgressForm = New ProgressForm()
+        progressForm.ProgressBar1.Minimum = 0
+        progressForm.ProgressBar1.Value = 0
 
         If alleDownload.Checked Then
 
@@ -170,7 +170,7 @@ Public Class Abfrage_Fenster
 
 
             searchCount = resultBox.Items.Count
-            newbackform.ProgressBar1.Maximum = searchCount
+            progressForm.ProgressBar1.Maximum = searchCount
 
             If wb Is Nothing Then
                 MsgBox("Bitte öffne zuerst ein Excel Workbook!")
@@ -205,7 +205,7 @@ Public Class Abfrage_Fenster
             End If
 
 
-            newbackform.Show()
+            progressForm.Show()
 
             ' create new worksheet and overview report
             Dim overviewWorksheet As Microsoft.Office.Interop.Excel.Worksheet = excelApplication.Worksheets.Add
@@ -304,11 +304,11 @@ Public Class Abfrage_Fenster
                 Catch ex As Exception
                     Globals.ThisAddIn.Application.DisplayAlerts = True
                     MsgBox(ex.ToString)
-                    newbackform.Close()
+                    progressForm.Close()
                     Exit Sub
                 End Try
 
-                newbackform.ProgressBar1.Value += 1
+                progressForm.ProgressBar1.Value += 1
                 Application.DoEvents()
             Next
 
@@ -331,8 +331,8 @@ Public Class Abfrage_Fenster
                 GoTo ExitDownload
             Else
 
-                newbackform.ProgressBar1.Maximum = 1
-                newbackform.Show()
+                progressForm.ProgressBar1.Maximum = 1
+                progressForm.Show()
 
                 Dim oXLWrksht As Microsoft.Office.Interop.Excel.Worksheet
 
@@ -384,12 +384,12 @@ Public Class Abfrage_Fenster
                 Catch ex As Exception
                     Globals.ThisAddIn.Application.DisplayAlerts = True
                     MsgBox(If(wb Is Nothing, "Bitte öffne zuerst ein Excel Workbook!", ex.ToString))
-                    newbackform.Close()
+                    progressForm.Close()
                     Exit Sub
                 End Try
 
 
-                newbackform.ProgressBar1.Value += 1
+                progressForm.ProgressBar1.Value += 1
                 Application.DoEvents()
                 oXLWrksht.Activate()
 
@@ -398,7 +398,7 @@ Public Class Abfrage_Fenster
 
         End If
 
-        newbackform.Close()
+        progressForm.Close()
 ExitDownload:
 
     End Sub
