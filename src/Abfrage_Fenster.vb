@@ -1,10 +1,7 @@
 Imports System.Net
-Imports System.Text
-Imports System.Linq
 Imports System.IO
 Imports System.Web
 Imports System.Text.Json
-Imports System.Text.Json.Serialization
 
 
 Public Class Abfrage_Fenster
@@ -42,7 +39,7 @@ Public Class Abfrage_Fenster
 
         ' set settings for search in config file
         My.Settings.searchTerm = Trim(companyBox.Text)
-        My.Settings.sucheJahr = Trim(searchyear)
+        My.Settings.sucheJahr = searchyear
         My.Settings.sucheSitz = Trim(boxFirmensitz.Text)
 
         My.Settings.companyRegisterNumber = Trim(companyRegisterNumber.Text)
@@ -91,7 +88,7 @@ Public Class Abfrage_Fenster
             ' start query
             Dim searchWebRequest As HttpWebRequest = HttpWebRequest.Create(searchUrl)
             searchWebRequest.UserAgent = "Test"
-            Dim searchresponseStream As Stream = CType(searchWebRequest.GetResponse(), HttpWebResponse).GetResponseStream()
+            Dim searchresponseStream As Stream = searchWebRequest.GetResponse().GetResponseStream()
             Dim searchhtml As String
             Using searchStreamReader As New StreamReader(searchresponseStream)
                 searchhtml = searchStreamReader.ReadToEnd()
@@ -116,7 +113,7 @@ Public Class Abfrage_Fenster
                     'Do not add empty rows
                     If Not String.IsNullOrEmpty(actRowString) Then
                         ' fill the resultsobject
-                        If actRowString.Contains(Trim(searchyear)) Then
+                        If actRowString.Contains(searchyear) Then
                             resultBox.Items.Add(actRowString)
                         End If
                     End If
