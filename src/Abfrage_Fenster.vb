@@ -89,14 +89,14 @@ Public Class Abfrage_Fenster
             Dim searchWebRequest As HttpWebRequest = HttpWebRequest.Create(searchUrl)
             searchWebRequest.UserAgent = "Test"
             Dim searchresponseStream As Stream = searchWebRequest.GetResponse().GetResponseStream()
-            Dim searchhtml As String
+            Dim searchJson As String
             Using searchStreamReader As New StreamReader(searchresponseStream)
-                searchhtml = searchStreamReader.ReadToEnd()
+                searchJson = searchStreamReader.ReadToEnd()
             End Using
 
             ' put report response into results box
 
-            Using doc As JsonDocument = JsonDocument.Parse(searchhtml)
+            Using doc As JsonDocument = JsonDocument.Parse(searchJson)
 
 
                 Dim root As JsonElement = doc.RootElement
