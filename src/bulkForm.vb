@@ -116,7 +116,7 @@ Public Class bulkForm
                         ' all non-empty results are kept. With "2021", only entries containing
                         ' "2021" remain.
                         If Not String.IsNullOrEmpty(item) AndAlso item.Contains(Trim(jahrColumn)) Then
-                            searchResultsCell.Items.Add(element.GetString())
+                            searchResultsCell.Items.Add(item)
                         End If
                     Next
                 End Using
@@ -326,7 +326,7 @@ Public Class bulkForm
                         For Each element As JsonElement In dataElement.EnumerateArray()
                             Dim item = element.GetString()
                             If Not String.IsNullOrEmpty(item) AndAlso item.Contains(Trim(jahrColumn)) Then
-                                searchResultsCell.Items.Add(element.GetString())
+                                searchResultsCell.Items.Add(item)
                             End If
                         Next
                     End Using
