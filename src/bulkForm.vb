@@ -263,7 +263,6 @@ Public Class bulkForm
         ' Force the UI to update
         Application.DoEvents()
 
-        '' NEW LOOP
         For Each row As DataGridViewRow In SearchGridView.Rows
             ' Exclude new row
             If row.IsNewRow Then Continue For

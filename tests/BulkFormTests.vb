@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-''' <summary>Jobs 6 to 10: the bulk window.</summary>
+''' <summary>The bulk window: new range, searches, download and closing.</summary>
 Public Class BulkFormTests
     Inherits AddInTest
 

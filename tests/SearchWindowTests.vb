@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-''' <summary>Jobs 1 to 5: the search window.</summary>
+''' <summary>The search window: start, search, downloads and opening the bulk window.</summary>
 Public Class SearchWindowTests
     Inherits AddInTest
 
